@@ -37,11 +37,7 @@ End Namespace
 
 Namespace Windows.Globalization
     Public Class ApplicationLanguages
-        Public Shared ReadOnly Property Languages As IReadOnlyList(Of String)
-            Get
-                Return {System.Globalization.CultureInfo.CurrentUICulture.Name}
-            End Get
-        End Property
+        Public Shared ReadOnly Property Languages As String() = {System.Globalization.CultureInfo.CurrentUICulture.Name}
     End Class
 End Namespace
 
@@ -52,23 +48,22 @@ Namespace Windows.UI.Xaml
     End Class
 
     Public Class Application
-        ' Each thread's dispatcher: the work that runs on it, in order.
+        ' The work queued for each thread's dispatcher.
         Friend Shared ReadOnly Dispatcher As New Threading.ThreadLocal(Of BlockingCollection(Of Action))(Function() New BlockingCollection(Of Action))
 
-        Public Event Suspending(sender As Object, e As ApplicationModel.SuspendingEventArgs)
+        Public Event Suspending(sender As Object, e As SuspendingEventArgs)
 
         Public ReadOnly Property DebugSettings As New DebugSettings
 
-        Protected Overridable Sub OnLaunched(e As ApplicationModel.Activation.LaunchActivatedEventArgs)
+        Protected Overridable Sub OnLaunched(e As LaunchActivatedEventArgs)
         End Sub
 
-        ' Launches the app, then runs its dispatcher on this thread until Enter or the end of the
-        ' input closes the window; then suspends it and returns once the deferral is completed.
+        ' Launches the app and runs its dispatcher until Enter or the end of the input closes the
+        ' window, then suspends it and returns once the deferral is completed.
         Public Shared Sub Start(callback As Func(Of Application))
             Dim app = callback()
-            app.OnLaunched(New ApplicationModel.Activation.LaunchActivatedEventArgs With {.Arguments = String.Join(" ", Environment.GetCommandLineArgs().Skip(1))})
-            Dim queue = Dispatcher.Value
-            Dim closed = False
+            app.OnLaunched(New LaunchActivatedEventArgs With {.Arguments = String.Join(" ", Environment.GetCommandLineArgs().Skip(1))})
+            Dim queue = Dispatcher.Value, closed = False
             Task.Run(Sub()
                          Console.ReadLine()
                          queue.Add(Sub() closed = True)
@@ -76,29 +71,28 @@ Namespace Windows.UI.Xaml
             Do Until closed
                 queue.Take()()
             Loop
-            app.Suspend()
-        End Sub
-
-        Private Sub Suspend()
-            Dim e As New ApplicationModel.SuspendingEventArgs
-            RaiseEvent Suspending(Me, e)
+            Dim e As New SuspendingEventArgs
+            app.RaiseSuspending(e)
             e.SuspendingOperation.Deferral?.Done.Wait()
         End Sub
 
-        ' Reads the .xaml file beside the program and builds what it declares into the component.
-        Public Shared Sub LoadComponent(component As Object, resourceLocator As Uri)
-            Dim path = IO.Path.Combine(AppContext.BaseDirectory, resourceLocator.AbsolutePath.TrimStart("/"c))
-            Build(component, XElement.Load(path), TryCast(component, FrameworkElement))
+        Private Sub RaiseSuspending(e As SuspendingEventArgs)
+            RaiseEvent Suspending(Me, e)
         End Sub
 
-        Private Shared Sub Build(parent As Object, node As XElement, root As FrameworkElement)
+        ' Builds what the .xaml file beside the program declares into the component.
+        Public Shared Sub LoadComponent(component As Object, resourceLocator As Uri)
+            Build(component, XElement.Load(AppContext.BaseDirectory & resourceLocator.AbsolutePath), component)
+        End Sub
+
+        Private Shared Sub Build(parent As Object, node As XElement, root As Object)
             For Each child In node.Elements()
                 Dim ns = child.Name.NamespaceName
-                Dim typeName = If(ns.StartsWith("using:"), ns.Substring(6), "Windows.UI.Xaml.Controls") & "." & child.Name.LocalName
-                Dim element = Activator.CreateInstance(AppDomain.CurrentDomain.GetAssemblies().Select(Function(a) a.GetType(typeName)).First(Function(t) t IsNot Nothing))
+                Dim type = If(ns.StartsWith("using:"), ns.Substring(6), "Windows.UI.Xaml.Controls") & "." & child.Name.LocalName
+                Dim element = Activator.CreateInstance(AppDomain.CurrentDomain.GetAssemblies().Select(Function(a) a.GetType(type)).First(Function(t) t IsNot Nothing))
                 Dim name = child.Attribute(XName.Get("Name", "http://schemas.microsoft.com/winfx/2006/xaml"))
-                If name IsNot Nothing Then root.Names(name.Value) = element
-                If TypeOf parent Is Controls.Grid Then parent.Children.Add(element) Else parent.Content = element
+                If name IsNot Nothing Then DirectCast(root, FrameworkElement).Names(name.Value) = element
+                If TypeOf parent Is Grid Then parent.Children.Add(element) Else parent.Content = element
                 Build(element, child, root)
             Next
         End Sub
@@ -108,13 +102,12 @@ Namespace Windows.UI.Xaml
         Friend ReadOnly Names As New Dictionary(Of String, Object)
 
         Public Function FindName(name As String) As Object
-            Return If(Names.ContainsKey(name), Names(name), Nothing)
+            Return Names.GetValueOrDefault(name)
         End Function
     End Class
 
     Public Class Window
         Public Shared ReadOnly Property Current As New Window
-
         Public Property Content As FrameworkElement
 
         ' The console is the window, and it is always shown.
@@ -127,7 +120,7 @@ Namespace Windows.UI.Xaml
 
         Public Event Tick(sender As Object, e As Object)
 
-        ' Raises Tick every Interval on the dispatcher of the thread that started the timer.
+        ' Raises Tick every Interval on the dispatcher of the thread that starts the timer.
         Public Sub Start()
             Dim queue = Application.Dispatcher.Value
             Task.Run(Async Function()
@@ -155,7 +148,7 @@ Namespace Windows.UI.Xaml.Controls
 
         Public Property Content As FrameworkElement
 
-        Protected Friend Overridable Sub OnNavigatedTo(e As Navigation.NavigationEventArgs)
+        Protected Friend Overridable Sub OnNavigatedTo(e As NavigationEventArgs)
         End Sub
     End Class
 
@@ -171,8 +164,9 @@ Namespace Windows.UI.Xaml.Controls
         Public Property Content As Object
         Public Property Language As String
 
-        Public Event NavigationFailed(sender As Object, e As Navigation.NavigationFailedEventArgs)
+        Public Event NavigationFailed(sender As Object, e As NavigationFailedEventArgs)
 
+        ' Shows a new page of that type; where none can be created, raises NavigationFailed.
         Public Function Navigate(sourcePageType As Type, parameter As Object) As Boolean
             Dim page As Page = Nothing
             Try
@@ -180,11 +174,11 @@ Namespace Windows.UI.Xaml.Controls
             Catch ex As MissingMethodException
             End Try
             If page Is Nothing Then
-                RaiseEvent NavigationFailed(Me, New Navigation.NavigationFailedEventArgs With {.SourcePageType = sourcePageType})
+                RaiseEvent NavigationFailed(Me, New NavigationFailedEventArgs With {.SourcePageType = sourcePageType})
                 Return False
             End If
             Content = page
-            page.OnNavigatedTo(New Navigation.NavigationEventArgs)
+            page.OnNavigatedTo(New NavigationEventArgs)
             Return True
         End Function
     End Class
